@@ -44,7 +44,7 @@ Public Class frmMain
     Private Sub dgvFolderList_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvFolderList.Resize
         ' Column 0 is hidden, so only columns 2 to 4 and a 30-pixel margin are subtracted. For
         ' example, a 640-wide form gives 640 - 90 - 110 - 80 - 30 = 330.
-        dgvFolderList.Columns(1).Width = Me.Width - dgvFolderList.Columns(2).Width - dgvFolderList.Columns(3).Width - dgvFolderList.Columns(4).Width - 30
+        dgvFolderList.Columns(1).Width = Math.Max(dgvFolderList.Columns(1).MinimumWidth, Me.Width - dgvFolderList.Columns(2).Width - dgvFolderList.Columns(3).Width - dgvFolderList.Columns(4).Width - 30)
     End Sub
     '------------------------------------------------------------
     '   データグリッドも含めた各制御の初期化
@@ -52,7 +52,7 @@ Public Class frmMain
     '------------------------------------------------------------
     Private Sub initCtl()
         '2枚の上に乗せている為、Frameの大きさで設定　文字列1列のフォルダパスの横幅
-        dgvFolderList.Columns(1).Width = Me.Width - dgvFolderList.Columns(2).Width - dgvFolderList.Columns(3).Width - dgvFolderList.Columns(4).Width - 30
+        dgvFolderList.Columns(1).Width = Math.Max(dgvFolderList.Columns(1).MinimumWidth, Me.Width - dgvFolderList.Columns(2).Width - dgvFolderList.Columns(3).Width - dgvFolderList.Columns(4).Width - 30)
 
         ' Changing this from True to False raises CheckedChanged, which reloads the grid once
         ' before the caller loads it again.

@@ -5,13 +5,6 @@ using System.Windows.Forms;
 namespace CommonUtil
 {
     /// <summary>
-    /// タブコントロールをクリック状態変化した時に発生
-    /// </summary>
-    /// <param name="sender"></param>
-    /// <param name="e"></param>
-    public delegate void ActivePageURLChangeEvent(object sender, EventArgs e);
-    
-    /// <summary>
     /// TABページコントロール
     /// </summary>
     public class MainTabCtrl : TabControl

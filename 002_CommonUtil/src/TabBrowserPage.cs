@@ -3,8 +3,6 @@ using System.Windows.Forms;
 
 namespace CommonUtil
 {
-    public delegate void PageURLChangeEvent(object sender, EventArgs e);
-
     public class TabBrowserPage : TabPage
     {
         /// <summary>

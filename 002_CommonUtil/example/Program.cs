@@ -14,6 +14,8 @@ namespace CommonUtilExample
     /// </summary>
     public class frmExample : frmCostom
     {
+        private const string SelectDisks = "SELECT Name, Used FROM Disk";
+
         public frmExample()
         {
             this.Text = "CommonUtil Example";
@@ -24,7 +26,6 @@ namespace CommonUtilExample
             split.Dock = DockStyle.Fill;
             split.Orientation = Orientation.Horizontal;
             MainTabCtrl tabs = new MainTabCtrl();
-            tabs.Name = "tabs";
             tabs.Dock = DockStyle.Fill;
             tabs.ActivePageURLChange += delegate { Console.WriteLine("ActivePageURLChange: " + tabs.SelectedIndex); };
             split.Panel1.Controls.Add(tabs);
@@ -95,10 +96,10 @@ namespace CommonUtilExample
                 used.SourceColumn = "Used";
                 ArrayList insert = new ArrayList { "INSERT INTO Disk (Name, Used) VALUES (?, ?)", new OleDbParameter[] { name, used } };
                 db.BeginTransact();
-                DataSet ds = db.GetDataSet("Disk", "SELECT Name, Used FROM Disk", insert, null, null);
+                DataSet ds = db.GetDataSet("Disk", SelectDisks, insert, null, null);
                 ds.Tables["Disk"].Rows.Add("C:", 120);
                 ds.Tables["Disk"].Rows.Add("D:", 300);
-                db.GetDataAdapter("SELECT Name, Used FROM Disk", insert, null, null).Update(ds, "Disk");
+                db.GetDataAdapter(SelectDisks, insert, null, null).Update(ds, "Disk");
                 Console.WriteLine("ID of E: " + DBManager.DoExecute("INSERT INTO Disk (Name, Used) VALUES ('E:', 450)"));
                 db.CommitTransact();
                 db.Close();
@@ -111,13 +112,13 @@ namespace CommonUtilExample
             db.Close();
             db.Open();
 
-            OleDbDataReader reader = db.GetDataReader("SELECT Name, Used FROM Disk");
+            OleDbDataReader reader = db.GetDataReader(SelectDisks);
             while (reader.Read())
             {
                 Console.WriteLine("Disk " + reader["Name"] + " " + reader["Used"]);
             }
             reader.Close();
-            DataSet disks = db.GetDataSet("SELECT Name, Used FROM Disk");
+            DataSet disks = db.GetDataSet(SelectDisks);
             db.Close();
             Console.WriteLine("isClose: " + db.isClose());
             return disks;

@@ -223,9 +223,11 @@ Public Class frmMain
     Private Function CheckInputText(ByVal updateMode As Integer) As Boolean
         Dim bl As Boolean
         If updateMode = UPDATE_MODE.Edit Or updateMode = UPDATE_MODE.Delete Then
-            ' The hidden column 0 is True only for parent rows. Subfolder rows are refused so that
-            ' only lines present in the file get rewritten.
-            bl = dgvFolderList.Item(0, dgvFolderList.CurrentCellAddress.Y).Value
+            ' The hidden column 0 is True only for parent rows. Subfolder rows, and no row at all,
+            ' are refused so that only lines present in the file get rewritten.
+            If dgvFolderList.CurrentCellAddress.Y >= 0 Then
+                bl = dgvFolderList.Item(0, dgvFolderList.CurrentCellAddress.Y).Value
+            End If
             If bl = False Then
                 'サブフォルダは、更新できないことを表示
                 MessageBox.Show("サブフォルダは、更新できません。リストから親フォルダーを選択してください。")
@@ -247,6 +249,11 @@ Public Class frmMain
             '制限容量は数字であること
             If IsNumeric(txtSize.Text) = False Then
                 MessageBox.Show("制限容量が数字では、ありません。")
+                Return False
+            End If
+            '制限容量は0以上であること（読み込み時にULongへ変換する為）
+            If CDbl(txtSize.Text) < 0 Then
+                MessageBox.Show("制限容量が0以上の数字では、ありません。")
                 Return False
             End If
         End If
@@ -300,7 +307,7 @@ Public Class frmMain
             temp = CType(al(i), String())
             ' Matches on the path text. Every line with that path is dropped.
             If temp(0) <> drw.Cells("colFolder").Value Then
-                sw.WriteLine(temp(0) & vbTab & temp(1))
+                sw.WriteLine(String.Join(vbTab, temp))
             End If
         Next
         sw.Close()
@@ -356,7 +363,7 @@ Public Class frmMain
             If drw.Cells("colFolder").Value = temp(0) Then
                 sw.WriteLine(Me.txtPath.Text & vbTab & Me.txtSize.Text)
             Else
-                sw.WriteLine(temp(0) & vbTab & temp(1))
+                sw.WriteLine(String.Join(vbTab, temp))
             End If
         Next
         sw.Close()

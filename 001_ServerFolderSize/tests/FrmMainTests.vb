@@ -159,35 +159,39 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S4_UpdateRewritesTheSelectedParentsLine()
+    Public Sub S4_UpdateRewritesTheSelectedParentsLineAndKeepsTheOthers()
+        WriteList(parentA & vbTab & "50", "", parentB & vbTab & "10")
         Open()
         Choose(1)
         Fill(missing, "20")
         Find(Of Button)("btnUpDate").PerformClick()
-        Assert.Equal({parentA & vbTab & "50", missing & vbTab & "20"}, ReadList())
+        Assert.Equal({parentA & vbTab & "50", "", missing & vbTab & "20"}, ReadList())
         Assert.Equal(missing & "||20|", Rows()(1))
     End Sub
 
     <Fact>
-    Public Sub S5_DeleteRemovesTheSelectedParentsLine()
+    Public Sub S5_DeleteRemovesTheSelectedParentsLineAndKeepsTheOthers()
+        WriteList(parentA & vbTab & "50", "", parentB & vbTab & "10")
         Open()
         Choose(0)
         Find(Of Button)("BtnDelete").PerformClick()
-        Assert.Equal({parentB & vbTab & "10"}, ReadList())
+        Assert.Equal({"", parentB & vbTab & "10"}, ReadList())
         Assert.Equal({parentB & "||10|"}, Rows())
     End Sub
 
     <Fact>
-    Public Sub S4_S5_ASubfolderRowIsNeitherUpdatedNorDeleted()
+    Public Sub S4_S5_ASubfolderRowOrNoRowIsNeitherUpdatedNorDeleted()
         Open()
         Find(Of CheckBox)("chkSubFolder").Checked = True
         Dim texts As New List(Of String)
         For Each button As String In {"btnUpDate", "BtnDelete"}
-            Choose(2)
-            Fill(missing, "20")
-            texts.AddRange(Answering(Sub() Find(Of Button)(button).PerformClick()))
+            For Each row As Integer In {2, -1}
+                If row < 0 Then Grid.CurrentCell = Nothing Else Choose(row)
+                Fill(missing, "20")
+                texts.AddRange(Answering(Sub() Find(Of Button)(button).PerformClick()))
+            Next
         Next
-        Assert.Equal(Enumerable.Repeat("サブフォルダは、更新できません。リストから親フォルダーを選択してください。", 2), texts)
+        Assert.Equal(Enumerable.Repeat("サブフォルダは、更新できません。リストから親フォルダーを選択してください。", 4), texts)
         Assert.Equal({parentA & vbTab & "50", parentB & vbTab & "10"}, ReadList())
     End Sub
 

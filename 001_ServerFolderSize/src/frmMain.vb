@@ -115,7 +115,7 @@ Public Class frmMain
                 Select Case mode
                     'ファイル名を表示モードの場合
                     Case DISP_MODE.File
-                        ' A limit that isn't a non-negative whole number, or a line with no tab,
+                        ' A limit outside 0 to ULong's maximum (decimals are rounded), or a line with no tab,
                         ' throws here. The row is then shown with blank columns.
                         dgvFolderList.Rows.Add(True, strArray(0), "", CType(strArray(1), ULong), "")
                     Case DISP_MODE.FileSize

@@ -158,15 +158,15 @@ Public Class frmMain
                             dgvFolderList.Rows.Add(False, dirs(i), "", CType(strArray(1), ULong), "")
                         ElseIf mode = DISP_MODE.FileSize Then   '容量を表示するなら、容量を調査する
                             'フォルダサイズファイルを読み込む
-                            Dim chientDi As IO.DirectoryInfo
-                            chientDi = New IO.DirectoryInfo(dirs(i))
+                            Dim childDi As IO.DirectoryInfo
+                            childDi = New IO.DirectoryInfo(dirs(i))
                             'フォルダのサイズ
-                            Dim chientSize As Double = GetDirectorySize(chientDi)                      '容量を調査
+                            Dim childSize As Double = GetDirectorySize(childDi)                      '容量を調査
 
-                            chientSize = chientSize / 1000 / 1000   'バイトをM bite
+                            childSize = childSize / 1000 / 1000   'バイトをM bite
                             ' Subfolder rows carry their parent's limit, so the percent is
                             ' measured against the parent's limit.
-                            dgvFolderList.Rows.Add(False, dirs(i), chientSize, CType(strArray(1), ULong), chientSize / CType(strArray(1), ULong) * 100)
+                            dgvFolderList.Rows.Add(False, dirs(i), childSize, CType(strArray(1), ULong), childSize / CType(strArray(1), ULong) * 100)
                         End If
                     Next
                 Catch
@@ -206,10 +206,10 @@ Public Class frmMain
             Exit Sub
         End If
         'フォルダパスファイルに書き込み（append＝末尾に追記）
-        Dim sr As New System.IO.StreamWriter(FOLDER_PATH_FILE, True, System.Text.Encoding.GetEncoding(932))    'Shift_JIS
+        Dim sw As New System.IO.StreamWriter(FOLDER_PATH_FILE, True, System.Text.Encoding.GetEncoding(932))    'Shift_JIS
         ' The limit is stored as typed and converted to ULong only when read back.
-        sr.WriteLine(txtPath.Text & vbTab & txtSize.Text) 'フォルダパスと制限サイズ
-        sr.Close()
+        sw.WriteLine(txtPath.Text & vbTab & txtSize.Text) 'フォルダパスと制限サイズ
+        sw.Close()
         initCtl()   '各制御の初期化
         'データグリッドに表示
         SetdgvFolderList(DISP_MODE.File)

@@ -237,7 +237,7 @@ namespace CommonUtil
 		}
 		public string DoExecuteScalar(string strCmd)
 		{
-			Object	objLastID	=	null;
+			Object	objValue	=	null;
 
 			try
 			{
@@ -246,14 +246,14 @@ namespace CommonUtil
 				{
 					cmd.Transaction = Transact;	
 				}
-				objLastID = cmd.ExecuteScalar();
+				objValue = cmd.ExecuteScalar();
 			}
 			catch(Exception ex)
 			{
 				throw ex;
 			}
 			// Throws if the query returns no rows, because ExecuteScalar then gives null.
-			return objLastID.ToString();
+			return objValue.ToString();
 		}
 	}
 }

@@ -43,8 +43,8 @@ namespace CommonUtil
                 this.AddNewTabPage("");
 
                 ContextMenuStrip contMenu = new ContextMenuStrip();
-                ToolStripItem menuTabDay = contMenu.Items.Add("タブを閉じる");
-                menuTabDay.Click += new EventHandler(MenuTabDelete_Click);
+                ToolStripItem menuTabDelete = contMenu.Items.Add("タブを閉じる");
+                menuTabDelete.Click += new EventHandler(MenuTabDelete_Click);
                 this.ContextMenuStrip = contMenu;
                 // A middle click closes the current tab, and any click also raises
                 // ActivePageURLChange.
@@ -68,13 +68,13 @@ namespace CommonUtil
             Boolean flag = true;
             try
             {
-                TabBrowserPage IrTabPage = new TabBrowserPage();
-                IrTabPage.IdNo = idNo;
-                this.TabPages.Add(IrTabPage);
-                this.SelectedTab = IrTabPage;
+                TabBrowserPage newTabPage = new TabBrowserPage();
+                newTabPage.IdNo = idNo;
+                this.TabPages.Add(newTabPage);
+                this.SelectedTab = newTabPage;
                 // The new page is selected before its handler is attached, so its first URL change
                 // is the first one relayed.
-                IrTabPage.PageURLChange += new PageURLChangeEvent(TabPage_PageURLChange);
+                newTabPage.PageURLChange += new PageURLChangeEvent(TabPage_PageURLChange);
                 
             }
             catch (Exception ex)

@@ -85,8 +85,8 @@ namespace CommonUtil
                 }
                 else if (c is TextBox)
                 {
-                    TextBox boks = (TextBox)c;
-                    if (boks.Multiline)
+                    TextBox txt_box = (TextBox)c;
+                    if (txt_box.Multiline)
                     {
                         // Multiline text boxes keep Enter for base handling so focus does not move
                         // away from them.

@@ -60,7 +60,7 @@ namespace CommonUtil
                     // SharedRow reads rows without unsharing them. A value set on a shared cell
                     // applies to every row sharing that cell.
                     DataGridViewRow Row = this.DataGridView.Rows.SharedRow(i);
-                    ((DataGridViewProgressBarCell)Row.Cells[this.Index]).Maximum = value; ;
+                    ((DataGridViewProgressBarCell)Row.Cells[this.Index]).Maximum = value;
                 }
             }
         }
@@ -89,7 +89,7 @@ namespace CommonUtil
                 for (int i = 0; i < RowCount; i++)
                 {
                     DataGridViewRow Row = this.DataGridView.Rows.SharedRow(i);
-                    ((DataGridViewProgressBarCell)Row.Cells[this.Index]).Mimimum = value; ;
+                    ((DataGridViewProgressBarCell)Row.Cells[this.Index]).Mimimum = value;
                 }
             }
         }

@@ -106,7 +106,7 @@ namespace CommonUtil
                 }
                 // Returning true marks Enter as consumed, so base handling, including any
                 // AcceptButton, never sees it.
-                return ((true));
+                return true;
             }
             else
             {

@@ -105,7 +105,7 @@ Public Class FrmMainTests
     End Function
 
     <Fact>
-    Public Sub S1_StartMakesTheDataFolderAndListsTheFoldersWithTheirLimits()
+    Public Sub StartMakesTheDataFolderAndListsTheFoldersWithTheirLimits()
         File.Delete(ListFile)
         Directory.Delete(DataFolder)
         Open().Close()
@@ -129,7 +129,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S2_BrowsePutsTheChosenFolderInThePathBox()
+    Public Sub BrowsePutsTheChosenFolderInThePathBox()
         Open()
         Part(Of FolderBrowserDialog)("FolderDlg").SelectedPath = parentB
         Answering(Sub() Find(Of Button)("btnReference").PerformClick())
@@ -137,7 +137,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S3_AddAppendsTheLineAndReloadsTheList()
+    Public Sub AddAppendsTheLineAndReloadsTheList()
         Open()
         Fill(missing, "5")
         Find(Of Button)("btnAdd").PerformClick()
@@ -147,7 +147,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S3_AddRefusesAnEmptyPathAnEmptyLimitAndALimitThatIsNoNumber()
+    Public Sub AddRefusesAnEmptyPathAnEmptyLimitAndALimitThatIsNoNumber()
         Open()
         Dim texts As New List(Of String)
         For Each input As String() In {New String() {"", "5"}, New String() {missing, ""}, New String() {missing, "abc"}}
@@ -159,7 +159,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S4_UpdateRewritesTheSelectedParentsLineAndKeepsTheOthers()
+    Public Sub UpdateRewritesTheSelectedParentsLineAndKeepsTheOthers()
         WriteList(parentA & vbTab & "50", "", parentB & vbTab & "10")
         Open()
         Choose(1)
@@ -170,7 +170,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S5_DeleteRemovesTheSelectedParentsLineAndKeepsTheOthers()
+    Public Sub DeleteRemovesTheSelectedParentsLineAndKeepsTheOthers()
         WriteList(parentA & vbTab & "50", "", parentB & vbTab & "10")
         Open()
         Choose(0)
@@ -180,7 +180,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S4_S5_ASubfolderRowOrNoRowIsNeitherUpdatedNorDeleted()
+    Public Sub ASubfolderRowOrNoRowIsNeitherUpdatedNorDeleted()
         Open()
         Find(Of CheckBox)("chkSubFolder").Checked = True
         Dim texts As New List(Of String)
@@ -196,7 +196,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S6_ShowSizesGivesMegabytesAndPercentAndOneMessageForAFolderThatCantBeRead()
+    Public Sub ShowSizesGivesMegabytesAndPercentAndOneMessageForAFolderThatCantBeRead()
         WriteList(parentA & vbTab & "50", missing & vbTab & "5", parentB & vbTab & "10")
         Open()
         Dim texts As List(Of String) = Answering(Sub() Find(Of Button)("BtnRefresh").PerformClick())
@@ -205,7 +205,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S7_SubfolderBoxListsEverySubfolderWithItsParentsLimit()
+    Public Sub SubfolderBoxListsEverySubfolderWithItsParentsLimit()
         Open()
         Find(Of CheckBox)("chkSubFolder").Checked = True
         Dim subFolder As String = Path.Combine(parentB, "sub")
@@ -215,7 +215,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S8_TimerRefreshesWithSizesEveryMinute()
+    Public Sub TimerRefreshesWithSizesEveryMinute()
         Open()
         Dim timer As Timer = Part(Of Timer)("timRefresh")
         Assert.True(timer.Enabled)
@@ -225,7 +225,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S9_FolderColumnFollowsTheWindowsWidth()
+    Public Sub FolderColumnFollowsTheWindowsWidth()
         Open()
         frm.Width = 800
         Assert.Equal(800 - 90 - 110 - 80 - 30, Grid.Columns("colFolder").Width)
@@ -234,7 +234,7 @@ Public Class FrmMainTests
     End Sub
 
     <Fact>
-    Public Sub S10_MinusAndPlusHideAndShowTheLowerPanel()
+    Public Sub MinusAndPlusHideAndShowTheLowerPanel()
         Open()
         Dim toggle As Button = Find(Of Button)("btnSizeHtml")
         toggle.PerformClick()
